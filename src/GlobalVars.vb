@@ -92,7 +92,7 @@ Module GlobalVars
     Public Function GetBinDecNum(ByVal Bin As String)
         ' this function converts the binary string  into the value of 
         ' such binary number.
-        Dim zebi As Integer, k As Integer
+        Dim DigitValue As Integer, k As Integer
 
         Dim BigVal As Long
         Dim CharPos As Integer
@@ -100,16 +100,16 @@ Module GlobalVars
         BigVal = 0
         CharPos = Len(Bin)
 
-        zebi = 0
+        DigitValue = 0
         k = 0
         ' Walks from the rightmost character, so k is the bit position counted from 1 at the least
         ' significant end.
         For k = 1 To CharPos
-            zebi = Val(Mid(Bin, CharPos, 1))
+            DigitValue = Val(Mid(Bin, CharPos, 1))
             CharPos = CharPos - 1
             ' Any character whose Val is non-zero counts as a set bit, and non-digit characters
             ' read as zero. For example, "101" gives 4 + 1 = 5, and an empty string gives 0.
-            If zebi <> "0" Then BigVal = BigVal + (2 ^ (k - 1))
+            If DigitValue <> "0" Then BigVal = BigVal + (2 ^ (k - 1))
         Next
 
         GetBinDecNum = BigVal
