@@ -109,7 +109,7 @@ Module GlobalVars
             CharPos = CharPos - 1
             ' Any character whose Val is non-zero counts as a set bit, and non-digit characters
             ' read as zero. For example, "101" gives 4 + 1 = 5, and an empty string gives 0.
-            If DigitValue <> "0" Then BigVal = BigVal + (2 ^ (k - 1))
+            If DigitValue <> 0 Then BigVal = BigVal + (2 ^ (k - 1))
         Next
 
         GetBinDecNum = BigVal
